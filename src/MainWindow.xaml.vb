@@ -55,6 +55,7 @@ Public Class MainWindow
 
     Private WithEvents ADRport As System.IO.Ports.SerialPort
     Public Sub New()
+        InitializeComponent()
 
         ' The port is only built here, at 115200 baud, 8 data bits, no parity and 1 stop bit, with
         ' its name read from the registry. It is opened in Window_Activated and closed in
@@ -106,6 +107,7 @@ Public Class MainWindow
         Button2.Visibility = Windows.Visibility.Hidden
         Button6.Visibility = Windows.Visibility.Hidden
         Window3_close = False
+        gomb_display()
 
     End Sub
 
@@ -779,7 +781,7 @@ Public Class MainWindow
         Try
             '32K = 32768 byte
             ADRport.ReadTimeout = 100
-            For i2 = 0 To 32757
+            For i2 = 0 To 32767
                 scdata(i2) = ADRport.ReadByte()
                 scdata_double(i2) = scdata(i2)
             Next
@@ -813,7 +815,7 @@ Public Class MainWindow
 
         ' The rest of the buffer is zeroed so samples from an earlier 32K capture do not show past
         ' the 4K block.
-        For i2 = 4095 To 32767
+        For i2 = 4096 To 32767
             scdata(i2) = 0
             scdata_double(i2) = scdata(i2)
         Next

@@ -234,8 +234,8 @@ Public Class SpectrumWindow
             Canvas.SetLeft(kurzor3, -20)
         End If
 
-        If Canvas.GetLeft(thumb3kurzor) > PSW Then
-            Canvas.SetLeft(kurzor3, PSW)
+        If Canvas.GetLeft(thumb3kurzor) > PSW - 20 Then
+            Canvas.SetLeft(kurzor3, PSW - 20)
         End If
 
         If tol.Text = "" Then
