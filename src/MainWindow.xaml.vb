@@ -590,7 +590,7 @@ Public Class MainWindow
     Private Sub Megnyitas_click()
 
         Dim objfile As System.IO.FileStream
-        Dim objStreamReader As System.IO.StreamReader
+        Dim objStreamReader As System.IO.StreamReader = Nothing
         Dim openFileDialog1 As New Microsoft.Win32.OpenFileDialog
 
         Try
@@ -615,7 +615,9 @@ Public Class MainWindow
             Next
             objStreamReader.Close()
         Catch objException As Exception
-            ' Catch any exception and display an error message.
+            ' Catch any exception and display an error message. A file that failed part-way is
+            ' closed here.
+            If objStreamReader IsNot Nothing Then objStreamReader.Close()
             MsgBox("The file specified could not be opened." &
               vbNewLine &
               "Error message:" & vbNewLine & vbNewLine &
@@ -785,9 +787,11 @@ Public Class MainWindow
                 scdata(i2) = ADRport.ReadByte()
                 scdata_double(i2) = scdata(i2)
             Next
+            hiba.Content = ""
 
         Catch ex As TimeoutException
-            hiba.Content = ""
+            ' A short record is drawn all the same, so the timeout is shown beside it.
+            hiba.Content = "Timeout"
         End Try
 
 
@@ -805,12 +809,13 @@ Public Class MainWindow
         Try
             '4K = 4096 byte
             ADRport.ReadTimeout = 100
-            For i2 = 0 To 4096
+            For i2 = 0 To 4095
                 scdata(i2) = ADRport.ReadByte()
                 scdata_double(i2) = scdata(i2)
             Next
-        Catch ex As TimeoutException
             hiba.Content = ""
+        Catch ex As TimeoutException
+            hiba.Content = "Timeout"
         End Try
 
         ' The rest of the buffer is zeroed so samples from an earlier 32K capture do not show past
@@ -901,19 +906,21 @@ Public Class MainWindow
 
     End Sub
     ''' <summary>
-    ''' P1 is closed together with the main window.
+    ''' P1 is closed together with the main window. Until then its close box only hides it.
     ''' </summary>
     Private Sub Mainwindow_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles Me.Closing, MyBase.Closing
+        Window3_close = True
         P1.close()
     End Sub
 
     ''' <summary>
     ''' This runs every second, even while the window is inactive. Any repeated capture comes before
-    ''' the clear and redraw, so new samples appear on the same tick. The full redraw also picks up
-    ''' zoom changes that did not move the scrollbar.
+    ''' the clear and redraw, so new samples appear on the same tick. It waits while the port is
+    ''' closed, that is while the window is inactive, and goes on once it is activated again. The
+    ''' full redraw also picks up zoom changes that did not move the scrollbar.
     ''' </summary>
     Private Sub TickMe()
-        If (sample_engedely4k = True) Then
+        If (sample_engedely4k = True) And ADRport.IsOpen Then
             Mintavetel()
         End If
         Horbar()

@@ -50,11 +50,10 @@ Public Class SpectrumWindow
 
         Horadata()
 
-        ' If either box is empty, tolij and igij keep their values from the last click.
-        If tol.Text <> "" And ig.Text <> "" Then
-            tolij = CInt(tol.Text)
-            igij = CInt(ig.Text)
-        End If
+        ' Horadata has set Xmin and Xmax from the boxes, with 0 and samplingRateHz/2 for an empty
+        ' one, so the plot and the cursor use the range that the labels show.
+        tolij = CInt(Xmin)
+        igij = CInt(Xmax)
 
 
         ' Converts Hz to a bin index, with bin width samplingRateHz/2/adatszam32k. For example,
@@ -65,7 +64,7 @@ Public Class SpectrumWindow
 
         Canvas3.Children.Clear()
 
-        If tol.Text = "" Then
+        If tol.Text = "" And ig.Text = "" Then
 
             ' ij is a class field because FFT_rajzol reads it. Each call draws one segment from
             ' pixel ij to ij+1.
@@ -203,18 +202,11 @@ Public Class SpectrumWindow
 
         MaxKereses()
 
-        Horadata()
+        ' Makes the peak reach the top of the 500 px canvas. A zero peak leaves the zoom as it is.
+        If maxvalue > 0 Then nagyitas.Text = 500 / maxvalue
 
-        Canvas3.Children.Clear()
-
-        ' Makes the peak reach the top of the 500 px canvas.
-        nagyitas.Text = 500 / maxvalue
-
-        For ij = 0 To PSW - 1
-
-            FFT_rajzol()
-
-        Next
+        ' Szamol_Click draws the range that the boxes set, as the labels and the cursor read it.
+        Szamol_Click(sender, e)
 
     End Sub
 
@@ -238,7 +230,7 @@ Public Class SpectrumWindow
             Canvas.SetLeft(kurzor3, PSW - 20)
         End If
 
-        If tol.Text = "" Then
+        If tol.Text = "" And ig.Text = "" Then
 
             baladat = CInt(PublicVars.adatszam32k / PSW * (Canvas.GetLeft(thumb3kurzor) + 20))
 
@@ -248,7 +240,7 @@ Public Class SpectrumWindow
 
         End If
 
-        If tol.Text <> "" Then
+        If tol.Text <> "" Or ig.Text <> "" Then
 
             Dim reszfft As Integer
 
@@ -369,9 +361,9 @@ Public Class SpectrumWindow
         polyline3.FillRule = FillRule.EvenOdd
 
         ' Pixel x reads bin adatszam32k/PSW*x, and y=0 at the top, so the trace rises from the
-        ' bottom of the 500 px canvas. The zoom is rounded by CInt.
-        Dim start3 As New Point(ij, 500 - (outputarray(CInt((PublicVars.adatszam32k) / PSW * ij)) * CInt(nagyitas.Text)))
-        Dim end3 As New Point(ij + 1, 500 - (outputarray(CInt((PublicVars.adatszam32k) / PSW * (ij + 1))) * CInt(nagyitas.Text)))
+        ' bottom of the 500 px canvas.
+        Dim start3 As New Point(ij, 500 - (outputarray(CInt((PublicVars.adatszam32k) / PSW * ij)) * CDbl(nagyitas.Text)))
+        Dim end3 As New Point(ij + 1, 500 - (outputarray(CInt((PublicVars.adatszam32k) / PSW * (ij + 1))) * CDbl(nagyitas.Text)))
 
         Dim pointc3 As New PointCollection
 
@@ -392,8 +384,8 @@ Public Class SpectrumWindow
         polyline3.FillRule = FillRule.EvenOdd
 
         ' Spreads bins AH..FH across the canvas width instead of the whole spectrum.
-        Dim start3 As New Point(ij, 500 - (outputarray(CInt((resztartomany) / PSW * ij + AH)) * CInt(nagyitas.Text)))
-        Dim end3 As New Point(ij + 1, 500 - (outputarray(CInt((resztartomany) / PSW * (ij + 1) + AH)) * CInt(nagyitas.Text)))
+        Dim start3 As New Point(ij, 500 - (outputarray(CInt((resztartomany) / PSW * ij + AH)) * CDbl(nagyitas.Text)))
+        Dim end3 As New Point(ij + 1, 500 - (outputarray(CInt((resztartomany) / PSW * (ij + 1) + AH)) * CDbl(nagyitas.Text)))
 
         Dim pointc3 As New PointCollection
 
@@ -410,6 +402,17 @@ Public Class SpectrumWindow
 
         ' Hidden rather than closed, so the arrays and settings stay for the next showing.
         Window3.Visibility = Visibility.Hidden
+
+    End Sub
+
+    Private Sub Window3_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+
+        ' The close box hides the window as Scope does, since a closed window can't be shown again
+        ' by the next FFT click. The main window sets Window3_close when it closes.
+        If Not Window3_close Then
+            e.Cancel = True
+            Window3.Visibility = Visibility.Hidden
+        End If
 
     End Sub
 End Class
