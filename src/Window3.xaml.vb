@@ -155,16 +155,17 @@ Public Class SpectrumWindow
             fmin.Content = "fmin.(Hz)=" & CStr(0)
             Xmin = 0
         Else
-            fmin.Content = "fmin.(Hz)=" & CStr(tol.Text)
-            Xmin = CDbl(tol.Text)
+            ' A frequency above samplingRateHz/2 has no bin, so the box is read up to that limit.
+            Xmin = Math.Min(CDbl(tol.Text), PublicVars.samplingRateHz / 2)
+            fmin.Content = "fmin.(Hz)=" & CStr(Xmin)
         End If
 
         If ig.Text = "" Then
             fmax.Content = "fmax.(Hz)=" & CStr(PublicVars.samplingRateHz / 2)
             Xmax = PublicVars.samplingRateHz / 2
         Else
-            fmax.Content = "fmax.(Hz)=" & CStr(ig.Text)
-            Xmax = CDbl(ig.Text)
+            Xmax = Math.Min(CDbl(ig.Text), PublicVars.samplingRateHz / 2)
+            fmax.Content = "fmax.(Hz)=" & CStr(Xmax)
         End If
 
     End Sub
