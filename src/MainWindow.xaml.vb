@@ -32,8 +32,7 @@ Public Class MainWindow
     Dim ivk As Long
     Dim sce, sce2 As Long
     Dim adatpontszama, adatpontszama2 As Integer
-    Dim intX, Xres As Integer
-    Dim intY, Yres As Integer
+    Dim Xres As Integer
     Dim kuadat1, kuadat2 As Integer
     Dim dragging As Boolean = False
     Dim dragging2 As Boolean = False
@@ -46,7 +45,7 @@ Public Class MainWindow
     Dim PTime As Single
     Dim Ffreki As Integer
     Dim ms As Integer
-    Dim P1 = New SpectrumWindow
+    Dim P1 As New SpectrumWindow
     ''' <summary>
     ''' Button6 sets this flag and Button2 clears it. While it is set, TickMe starts a new capture
     ''' every tick.
@@ -77,7 +76,6 @@ Public Class MainWindow
     Private Sub OpenWindow(ByVal sender As Object, ByVal e As RoutedEventArgs)
         ' Instantiate the dialog box
         Dim dlg As New Window1
-        Dim dialogContent As Object = dlg.Content
         dlg.Owner = Me
         dlg.Show()
     End Sub
@@ -101,7 +99,7 @@ Public Class MainWindow
         labelsc2.Content = "Scale/1-30"
         ' This is the offset of the vertical scrollbar from its midpoint. With the XAML values 0,
         ' 400 and 200 it is (400 - 0) / 2 - 200 = 0.
-        YK = (((ScrollbarVer.Maximum - ScrollbarVer.Minimum) / 2.0 - ScrollbarVer.Value) * 1.0)
+        YK = (ScrollbarVer.Maximum - ScrollbarVer.Minimum) / 2.0 - ScrollbarVer.Value
         Button1.Visibility = Windows.Visibility.Visible
         FFT.Visibility = Windows.Visibility.Visible
         Button2.Visibility = Windows.Visibility.Hidden
@@ -131,7 +129,7 @@ Public Class MainWindow
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As RoutedEventArgs) Handles Button1.Click
-        KU = KU + 1
+        KU = Not KU
         If KU = True Then
             Button1.Background = New SolidColorBrush(Color.FromArgb(&HFF, &HF3, &H8B, &HE))
         Else
@@ -246,10 +244,7 @@ Public Class MainWindow
         ScrollbarHor.Value = 0
     End Sub
     Private Sub Window_Loaded(ByVal sender As Object, ByVal e As RoutedEventArgs)
-        intX = SystemParameters.PrimaryScreenWidth
-        intY = SystemParameters.PrimaryScreenHeight
-        Xres = intX
-        Yres = intY
+        Xres = SystemParameters.PrimaryScreenWidth
         ' Screens 1920 px or wider get a 1640 px canvas. The second test catches everything
         ' narrower, so exactly one branch applies.
         If ((Xres = 1920) Or Xres > 1920) Then
@@ -771,10 +766,9 @@ Public Class MainWindow
 
         ' P1 is a single instance created with this window, and every FFT click shows that same
         ' instance.
-        Dim spectrumContent As Object = P1.Content
         P1.Owner = Me
         P1.Show()
-        P1.focus()
+        P1.Focus()
 
 
     End Sub
@@ -908,9 +902,9 @@ Public Class MainWindow
     ''' <summary>
     ''' P1 is closed together with the main window. Until then its close box only hides it.
     ''' </summary>
-    Private Sub Mainwindow_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles Me.Closing, MyBase.Closing
+    Private Sub Mainwindow_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles Me.Closing
         Window3_close = True
-        P1.close()
+        P1.Close()
     End Sub
 
     ''' <summary>
