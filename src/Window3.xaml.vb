@@ -5,10 +5,7 @@ Imports System.Windows.Media
 Imports System.Numerics
 Imports DSPLib
 Public Class SpectrumWindow
-    Dim intX As Integer
     Dim Xres As Integer
-    Dim intY As Integer
-    Dim Yres As Integer
     Dim PSW As Integer
     Dim resztartomany As Integer
     Dim FH As Integer
@@ -60,7 +57,7 @@ Public Class SpectrumWindow
         ' 65536 Hz and 16384 bins give 2 Hz per bin, so 1000 Hz is bin 500.
         FH = CInt(igij / (PublicVars.samplingRateHz / 2 / PublicVars.adatszam32k))
         AH = CInt(tolij / (PublicVars.samplingRateHz / 2 / PublicVars.adatszam32k))
-        resztartomany = CInt(FH - AH)
+        resztartomany = FH - AH
 
         Canvas3.Children.Clear()
 
@@ -86,13 +83,9 @@ Public Class SpectrumWindow
 
     End Sub
 
-    Private Sub Window3_Loaded(sender As Object, e As RoutedEventArgs) Handles MyBase.Loaded, Me.Loaded
+    Private Sub Window3_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
 
-        intX = System.Windows.SystemParameters.PrimaryScreenWidth
-        intY = System.Windows.SystemParameters.PrimaryScreenHeight
-
-        Xres = intX
-        Yres = intY
+        Xres = System.Windows.SystemParameters.PrimaryScreenWidth
 
 
         ' PSW follows the canvas width, so both drawing and cursor mapping use one segment per
@@ -152,20 +145,20 @@ Public Class SpectrumWindow
     Sub Horadata()
 
         If tol.Text = "" Then
-            fmin.Content = "fmin.(Hz)=" & CStr(0)
+            fmin.Content = "fmin.(Hz)=0"
             Xmin = 0
         Else
             ' A frequency above samplingRateHz/2 has no bin, so the box is read up to that limit.
             Xmin = Math.Min(CDbl(tol.Text), PublicVars.samplingRateHz / 2)
-            fmin.Content = "fmin.(Hz)=" & CStr(Xmin)
+            fmin.Content = "fmin.(Hz)=" & Xmin
         End If
 
         If ig.Text = "" Then
-            fmax.Content = "fmax.(Hz)=" & CStr(PublicVars.samplingRateHz / 2)
+            fmax.Content = "fmax.(Hz)=" & PublicVars.samplingRateHz / 2
             Xmax = PublicVars.samplingRateHz / 2
         Else
             Xmax = Math.Min(CDbl(ig.Text), PublicVars.samplingRateHz / 2)
-            fmax.Content = "fmax.(Hz)=" & CStr(Xmax)
+            fmax.Content = "fmax.(Hz)=" & Xmax
         End If
 
     End Sub
@@ -191,9 +184,9 @@ Public Class SpectrumWindow
 
         ' Horadata ran before the range boxes were cleared, so the labels are reset here to the
         ' full range.
-        fmin.Content = "fmin.(Hz)=" & CStr(0)
+        fmin.Content = "fmin.(Hz)=0"
 
-        fmax.Content = "fmax.(Hz)=" & CStr(PublicVars.samplingRateHz / 2)
+        fmax.Content = "fmax.(Hz)=" & PublicVars.samplingRateHz / 2
 
     End Sub
 
@@ -269,9 +262,6 @@ Public Class SpectrumWindow
         Dim j As Integer
         Const FFTlen As Integer = 32768
 
-        Dim datag() As Double
-        datag = PublicVars.scdata_double
-
         ' These checks follow the ComboBox item order. If the text matches no item, ablak keeps
         ' its previous value.
         If CBablak.Text = "None" Then
@@ -319,7 +309,7 @@ Public Class SpectrumWindow
 
 
         Dim windowCoeffs() As Double = DSPLib.DSP.Window.Coefficients(ablak, FFTlen)
-        Dim windowedData() As Double = DSPLib.DSP.Math.Multiply(datag, windowCoeffs)
+        Dim windowedData() As Double = DSPLib.DSP.Math.Multiply(PublicVars.scdata_double, windowCoeffs)
 
         ' Multiplying by this factor offsets the amplitude lost to the window taper.
         Dim scaleFactor_signal As Double = DSP.Window.ScaleFactor.Signal(windowCoeffs)
@@ -327,8 +317,7 @@ Public Class SpectrumWindow
         Dim fftCalc As New FFT()
 
         fftCalc.Initialize(FFTlen, 0)
-        Dim fftValues() As Complex
-        fftValues = fftCalc.Execute(windowedData)
+        Dim fftValues() As Complex = fftCalc.Execute(windowedData)
 
         Dim fftMag() As Double = DSPLib.DSP.ConvertComplex.ToMagnitude(fftValues)
 
@@ -363,8 +352,8 @@ Public Class SpectrumWindow
 
         ' Pixel x reads bin adatszam32k/PSW*x, and y=0 at the top, so the trace rises from the
         ' bottom of the 500 px canvas.
-        Dim start3 As New Point(ij, 500 - (outputarray(CInt((PublicVars.adatszam32k) / PSW * ij)) * CDbl(nagyitas.Text)))
-        Dim end3 As New Point(ij + 1, 500 - (outputarray(CInt((PublicVars.adatszam32k) / PSW * (ij + 1))) * CDbl(nagyitas.Text)))
+        Dim start3 As New Point(ij, 500 - (outputarray(CInt(PublicVars.adatszam32k / PSW * ij)) * CDbl(nagyitas.Text)))
+        Dim end3 As New Point(ij + 1, 500 - (outputarray(CInt(PublicVars.adatszam32k / PSW * (ij + 1))) * CDbl(nagyitas.Text)))
 
         Dim pointc3 As New PointCollection
 
@@ -385,8 +374,8 @@ Public Class SpectrumWindow
         polyline3.FillRule = FillRule.EvenOdd
 
         ' Spreads bins AH..FH across the canvas width instead of the whole spectrum.
-        Dim start3 As New Point(ij, 500 - (outputarray(CInt((resztartomany) / PSW * ij + AH)) * CDbl(nagyitas.Text)))
-        Dim end3 As New Point(ij + 1, 500 - (outputarray(CInt((resztartomany) / PSW * (ij + 1) + AH)) * CDbl(nagyitas.Text)))
+        Dim start3 As New Point(ij, 500 - (outputarray(CInt(resztartomany / PSW * ij + AH)) * CDbl(nagyitas.Text)))
+        Dim end3 As New Point(ij + 1, 500 - (outputarray(CInt(resztartomany / PSW * (ij + 1) + AH)) * CDbl(nagyitas.Text)))
 
         Dim pointc3 As New PointCollection
 
